@@ -1,0 +1,492 @@
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
+Imports System.Drawing.Printing
+Imports System.Drawing.Font
+Imports iTextSharp.text.html.HtmlTags
+
+Partial Public Class POUpdtPUR
+    Inherits System.Windows.Forms.Form
+
+#Region "GridView Module"
+    ''' <summary>
+    ''' Builds the order-line grid from scratch. Every column is created here and then added in a
+    ''' fixed order that sets the left-to-right layout. Read-only text and numeric cells get a
+    ''' lavender background, while editable cells and the lookup buttons keep the default, so the
+    ''' colour shows the user which cells take typing.
+    ''' </summary>
+    Private Sub SetupGridView1()
+
+        Dim colHeader1 As New DataGridViewTextBoxColumn 'tranno
+        With colHeader1
+            .HeaderText = "#."
+            .Name = "tranno"
+            ' DataPropertyName must match a field name in the bound data source, or the column
+            ' stays empty when the grid is bound. Name is the key used to find the column in
+            ' Columns and Cells and need not equal it. This holds for every column below.
+            .DataPropertyName = "tranno"
+            .Width = 35
+            ' Typed as Double and read-only, so the line number is shown as a number but cannot be
+            ' edited in the grid.
+            .ValueType = GetType(System.Double)
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            ' Header-click sorting is off, so clicking this header leaves the row order as it is.
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .DefaultCellStyle.BackColor = Color.Lavender
+        End With
+
+
+        Dim colHeader3 As New DataGridViewTextBoxColumn 'locacode
+        With colHeader3
+            .HeaderText = "Store Id"
+            .Name = "locacode"
+            .DataPropertyName = "locacode"
+            .ValueType = GetType(System.String)
+            .Width = 40
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            .Visible = True
+        End With
+
+
+        Dim colHeader4a As New DataGridViewButtonColumn
+        With colHeader4a
+            .HeaderText = ">"
+            .Name = "h_locacode"
+            .DataPropertyName = "_locacode"
+            .Text = ">"
+            .Width = 20
+            ' ReadOnly on a button column stops cell editing, not clicks. The button still raises
+            ' the grid's cell click events.
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.String)
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            .Visible = True
+        End With
+
+        Dim colHeader11 As New DataGridViewTextBoxColumn 'locadesc
+        With colHeader11
+            .HeaderText = "StoreName"
+            .ValueType = GetType(System.String)
+            .Name = "locadesc"
+            .DataPropertyName = "locadesc"
+            .Width = 75
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            .DefaultCellStyle.BackColor = Color.Lavender
+        End With
+
+        Dim colHeader12 As New DataGridViewTextBoxColumn 'itemcode
+        With colHeader12
+            .HeaderText = "ItemCode"
+            .Name = "itemcode"
+            .DataPropertyName = "itemcode"
+            .ValueType = GetType(System.String)
+            .Width = 75
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+        End With
+
+        Dim colHeader13a As New DataGridViewButtonColumn
+        With colHeader13a
+            .HeaderText = ">"
+            .Text = ">"
+            .Name = "h_itemcode"
+            .DataPropertyName = "h_itemcode"
+            .Width = 20
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.String)
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+        End With
+
+        Dim colHeader14 As New DataGridViewTextBoxColumn 'itemdesc
+        With colHeader14
+            .HeaderText = "Description"
+            .ValueType = GetType(System.String)
+            .Name = "itemdesc"
+            .DataPropertyName = "itemdesc"
+            .Width = 250
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            .DefaultCellStyle.BackColor = Color.Lavender
+        End With
+
+        Dim colHeader41 As New DataGridViewTextBoxColumn 'pkngunit
+        With colHeader41
+            .HeaderText = "Unit"
+            .ValueType = GetType(System.String)
+            .Name = "pkngunit"
+            .DataPropertyName = "pkngunit"
+            .Width = 35
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            .DefaultCellStyle.BackColor = Color.Lavender
+        End With
+
+        Dim colHeader42 As New DataGridViewTextBoxColumn 'itemexpiry
+        With colHeader42
+            .HeaderText = "EXPIRY_TYPE"
+            .ValueType = GetType(System.String)
+            .Name = "itemexpiry"
+            .DataPropertyName = "itemexpiry"
+            .Width = 35
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            .DefaultCellStyle.BackColor = Color.Lavender
+        End With
+
+        Dim colHeader15 As New DataGridViewTextBoxColumn 'itembatchno
+        With colHeader15
+            .HeaderText = "Item Batch No."
+            .ValueType = GetType(System.String)
+            .Name = "itembatchno"
+            .DataPropertyName = "itembatchno"
+            .Width = 70
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+        End With
+
+        Dim colHeader16a As New DataGridViewButtonColumn
+        With colHeader16a
+            .HeaderText = ">"
+            .Text = ">"
+            .Name = "h_itembatchno"
+            .DataPropertyName = "h_itembatchno"
+            .Width = 20
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.String)
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+        End With
+
+        Dim colHeader26 As New DataGridViewNumericTextBoxColumn 'mrprate
+        With colHeader26
+            .HeaderText = "@MRP Rate"
+            .Name = "mrprate"
+            .DataPropertyName = "mrprate"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            ' Decimal holds values such as 0.1 exactly, which Double cannot. The rate, quantity
+            ' and amount columns all use it, so adding line values does not pick up binary
+            ' rounding.
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            ' Limits typed text to 15 characters, counting the decimal point and any separators.
+            ' For example, 12345678901.2345 is 16 characters and cannot be typed in full.
+            .MaxInputLength = 15
+            ' Format changes only how the value is shown, not the stored value. Rates, quantities
+            ' and percentages show four decimals, so 1234.5 appears as "1,234.5000". Group and
+            ' decimal separators follow the current culture.
+            .DefaultCellStyle.Format = "#,##0.0000"
+        End With
+
+        Dim colHeader17 As New DataGridViewTextBoxColumn 'expdate
+        With colHeader17
+            .HeaderText = "ExpiryDate"
+            .Name = "expdate"
+            .DataPropertyName = "expdate"
+            ' The expiry date is held as text, not DateTime, so the grid neither checks nor
+            ' formats it as a date. Its value is whatever is typed or set by code.
+            .ValueType = GetType(System.String)
+            .Width = 75
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+        End With
+
+        Dim colHeader18b As New DataGridViewButtonColumn
+        With colHeader18b
+            .HeaderText = ">"
+            .Text = ">"
+            .Name = "h_expdate"
+            .DataPropertyName = "h_expdate"
+            .Width = 20
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.String)
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+        End With
+
+        Dim colHeader5 As New DataGridViewTextBoxColumn 'batchid
+        With colHeader5
+            .HeaderText = "BatchId"
+            .ValueType = GetType(System.String)
+            .Name = "batchid"
+            .DataPropertyName = "batchid"
+            .Width = 70
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            .DefaultCellStyle.BackColor = Color.Lavender
+        End With
+
+        Dim colHeader10 As New DataGridViewTextBoxColumn 'sysbatchid
+        With colHeader10
+            .HeaderText = "SysBatchId"
+            .ValueType = GetType(System.String)
+            .Name = "sysbatchid"
+            .DataPropertyName = "sysbatchid"
+            .Width = 70
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .SortMode = DataGridViewColumnSortMode.NotSortable
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            .DefaultCellStyle.BackColor = Color.Lavender
+        End With
+
+
+        Dim colHeader6 As New DataGridViewNumericTextBoxColumn
+        With colHeader6
+            .HeaderText = "Qty"
+            .Name = "qty"
+            .DataPropertyName = "qty"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .MaxInputLength = 15
+            .DefaultCellStyle.Format = "#,##0.0000"
+        End With
+
+        Dim colHeader7 As New DataGridViewNumericTextBoxColumn
+        With colHeader7
+            .HeaderText = "@Rate"
+            .Name = "rate"
+            .DataPropertyName = "rate"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .MaxInputLength = 15
+            .DefaultCellStyle.Format = "#,##0.0000"
+        End With
+
+        Dim colHeader70 As New DataGridViewNumericTextBoxColumn
+        With colHeader70
+            .HeaderText = "Amount"
+            .Name = "amount"
+            .DataPropertyName = "amount"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .MaxInputLength = 15
+            ' Money columns show two decimals, against four for rates and quantities. A product of
+            ' a rate and a quantity can therefore carry more precision than is displayed: 3 ×
+            ' 1.3333 = 3.9999 shows as "4.00".
+            .DefaultCellStyle.Format = "#,##0.00"
+        End With
+
+        Dim colHeader71 As New DataGridViewNumericTextBoxColumn
+        With colHeader71
+            .HeaderText = "Disc%"
+            .Name = "discpct"
+            .DataPropertyName = "discpct"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .MaxInputLength = 15
+            .DefaultCellStyle.Format = "#,##0.0000"
+        End With
+
+
+        Dim colHeader72a As New DataGridViewNumericTextBoxColumn
+        With colHeader72a
+            .HeaderText = "Discount"
+            .Name = "discamnt"
+            .DataPropertyName = "discamnt"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .MaxInputLength = 15
+            .DefaultCellStyle.Format = "#,##0.00"
+        End With
+
+        Dim colHeader73 As New DataGridViewNumericTextBoxColumn
+        With colHeader73
+            .HeaderText = "STax%"
+            .Name = "staxpct"
+            .DataPropertyName = "staxpct"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .MaxInputLength = 15
+            .DefaultCellStyle.Format = "#,##0.0000"
+        End With
+
+        Dim colHeader74a As New DataGridViewNumericTextBoxColumn
+        With colHeader74a
+            .HeaderText = "SalesTax"
+            .Name = "staxamnt"
+            .DataPropertyName = "staxamnt"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = False
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .MaxInputLength = 15
+            .DefaultCellStyle.Format = "#,##0.00"
+        End With
+
+
+        Dim colHeader92a As New DataGridViewNumericTextBoxColumn
+        With colHeader92a
+            .HeaderText = "NetAmount"
+            .Name = "netamnt"
+            .DataPropertyName = "netamnt"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .MaxInputLength = 15
+            .DefaultCellStyle.Format = "#,##0.00"
+            .DefaultCellStyle.BackColor = Color.Lavender
+        End With
+
+        Dim colHeader91b As New DataGridViewNumericTextBoxColumn
+        With colHeader91b
+            .HeaderText = "OthrAmnt"
+            .Name = "othramnt"
+            .DataPropertyName = "othramnt"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .MaxInputLength = 15
+            .DefaultCellStyle.Format = "#,##0.00"
+            .DefaultCellStyle.BackColor = Color.Lavender
+        End With
+
+        Dim colHeader83 As New DataGridViewNumericTextBoxColumn
+        With colHeader83
+            .HeaderText = "ItemCostPrice"
+            .Name = "itemconsprice"
+            .DataPropertyName = "itemconsprice"
+            .AllowDecimal = True
+            .Width = 75
+            .ReadOnly = True
+            .Frozen = False
+            .Resizable = DataGridViewTriState.True
+            .ValueType = GetType(System.Decimal)
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            .MaxInputLength = 15
+            .DefaultCellStyle.Format = "#,##0.00"
+            .DefaultCellStyle.BackColor = Color.Lavender
+        End With
+
+        With DataGridView1
+            ' Rows can only be added or removed by code. There is no blank new row at the bottom,
+            ' and the Delete key does not drop lines.
+            .AllowUserToAddRows = False
+            .AllowUserToDeleteRows = False
+            .AllowUserToResizeColumns = True
+            ' Existing columns are removed first, so calling this again rebuilds the grid instead
+            ' of appending a second set of columns.
+            .Columns.Clear()
+
+            ' The add order is the display order. Each ">" button column is added directly after
+            ' the column it serves (store, item, batch, expiry date), so moving one without its
+            ' partner separates the button from its field.
+            .Columns.Add(colHeader1)
+            .Columns.Add(colHeader3)
+            .Columns.Add(colHeader4a)
+            .Columns.Add(colHeader11)
+            .Columns.Add(colHeader12)
+            .Columns.Add(colHeader13a)
+            .Columns.Add(colHeader14)
+            .Columns.Add(colHeader41)
+            .Columns.Add(colHeader42)
+            .Columns.Add(colHeader15)
+            .Columns.Add(colHeader16a)
+            .Columns.Add(colHeader26)
+            .Columns.Add(colHeader17)
+            .Columns.Add(colHeader18b)
+            .Columns.Add(colHeader5)
+            .Columns.Add(colHeader10)
+            .Columns.Add(colHeader6)
+            .Columns.Add(colHeader7)
+            .Columns.Add(colHeader70)
+            .Columns.Add(colHeader71)
+            .Columns.Add(colHeader72a)
+            .Columns.Add(colHeader73)
+            .Columns.Add(colHeader74a)
+            .Columns.Add(colHeader92a)
+            .Columns.Add(colHeader91b)
+            .Columns.Add(colHeader83)
+
+            ' Forces a repaint so the new columns appear at once.
+            .Refresh()
+        End With
+    End Sub
+#End Region
+End Class
