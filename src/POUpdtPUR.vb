@@ -81,7 +81,11 @@ Partial Public Class POUpdtPUR
         End Select
     End Function
 
-    Private Sub OEUpdtSLS_Load(sender As System.Object, e As System.EventArgs)
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Private Sub OEUpdtSLS_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim loca As DataTable
         Dim tbl As DataTable
         Dim RelDate As String
