@@ -15,14 +15,38 @@ Module Helpers
 
     ' Loads seed.sql and opens the screen as the start does, for a voucher type and document.
     Function OpenScreen(Optional ByVal vochType As String = "PUR", Optional ByVal linkDoc As String = "") As POUpdtPUR
-        Start.SetSession({vochType, "Purchase Entry", linkDoc})
+        Start.SetSession({vochType})
         Assert.Equal("", exec_sql(dsnCompType, dsnCompStr, File.ReadAllText(Path.Combine(sComponentPath, "seed.sql"))))
+        Return Reopen(vochType, linkDoc)
+    End Function
+
+    ' Opens the screen on the database as it is; sAccess is the user's rights.
+    Function Reopen(ByVal vochType As String, ByVal linkDoc As String, Optional ByVal access As String = "1111") As POUpdtPUR
+        Start.SetSession({vochType, "Purchase Entry", linkDoc})
+        sAccess = access
         Seen.Clear() : Answers.Clear() : Answered.Clear()
+        Ticker.Stop() : Ticker.Start()
         Dim frm As New POUpdtPUR
         frm.Show()
         Application.DoEvents()
         Return frm
     End Function
+
+    ' New, then a purchase of 10 x 12.50 of item 1 (5% tax) in batch B7 from vendor 2001, with
+    ' 20 of cartage: a bill of 151.25, not yet saved.
+    Sub EnterPurchase(ByVal frm As POUpdtPUR)
+        frm.cmdNew.PerformClick()
+        frm.corrcode.Text = "2001"
+        Raise(frm.corrcode, "OnLostFocus", EventArgs.Empty)
+        frm.BAdd1.PerformClick()
+        EditCell(frm, 0, "itemcode", "1")
+        EditCell(frm, 0, "itembatchno", "B7")
+        frm.DataGridView1.Rows(0).Cells("expdate").Value = "20271130"
+        EditCell(frm, 0, "qty", "10")
+        EditCell(frm, 0, "rate", "12.5")
+        frm.cartcode.Text = "3001"
+        frm.cartamnt.Text = "20"
+    End Sub
 
     Function Sql(ByVal mQuery As String, ByVal ParamArray values() As Object) As DataTable
         Return getdata(dsnCompType, dsnCompStr, mQuery, values)
@@ -32,22 +56,21 @@ Module Helpers
         Return CStr(Sql(mQuery, values).Rows(0).Item(0))
     End Function
 
-    ' Queues answers for the next modal dialogs, one each, in the order they open.
+    ' Queues answers for the next modal dialogs, one each, in the order they open. A dialog that
+    ' finds no answer is closed; either way its text goes to Seen.
     Sub Answer(ByVal ParamArray handlers() As Action(Of Form))
         For Each handler In handlers
             Answers.Enqueue(handler)
         Next
-        Ticker.Start()
     End Sub
 
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
-        If Answers.Count = 0 Then Ticker.Stop() : Return
         For Each f As Form In Application.OpenForms
             If f.Modal And f.Visible And Not Answered.Contains(f) Then
                 Answered.Add(f)
                 Dim msg As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                 Seen.Add(If(msg Is Nothing, f.GetType().Name, CStr(msg.GetValue(f))))
-                Answers.Dequeue()(f)
+                If Answers.Count > 0 Then Answers.Dequeue()(f) Else f.Close()
                 Return
             End If
         Next
