@@ -216,7 +216,7 @@ Partial Public Class POUpdtPUR
         If AddMode = vbEmpty Then
             Dim dt As DataTable
             Me.mQuery = "select count(*) as cnt from ictrancns where (iscancel is null or iscancel<=0) and "
-            Me.mQuery &= "sysbatchid in(select x.sysbatchid from ictraninw x "
+            Me.mQuery &= "sysbatchid in(select x.sysbatchid from ictran x "
             Me.mQuery &= "where (x.iscancel is null or x.iscancel<=0) and x.brancode=" & Val(Me.brancode.Text) & " and "
             Me.mQuery &= "x.vochtype='" & Replace(Trim(Me.vochtype.Text), "'", "''") & "' and x.vochno='" & Replace(Trim(Me.vochno.Text), "'", "''") & "' "
             Me.mQuery &= ") "
@@ -242,7 +242,7 @@ Partial Public Class POUpdtPUR
         If AddMode = vbEmpty Then
             Dim vochdate As Date = Me.vochdate.Value
             Me.mQuery = "select count(*) as cnt from ictrancns where (iscancel is null or iscancel<=0) and "
-            Me.mQuery &= "sysbatchid in(select x.sysbatchid from ictraninw x "
+            Me.mQuery &= "sysbatchid in(select x.sysbatchid from ictran x "
             Me.mQuery &= "where (x.iscancel is null or x.iscancel<=0) and x.brancode=" & Val(Me.brancode.Text) & " and "
             Me.mQuery &= "x.vochtype='" & Replace(Trim(Me.vochtype.Text), "'", "''") & "' and x.vochno='" & Replace(Trim(Me.vochno.Text), "'", "''") & "' "
             Me.mQuery &= ") "

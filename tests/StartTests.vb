@@ -18,4 +18,44 @@ Public Class StartTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Sub LinkedDocument_OpensWithTheVoucherLoaded()
+        Dim frm = OpenScreen()
+        EnterPurchase(frm)
+        frm.cmdSav.PerformClick()
+        frm.Close()
+        frm = Reopen("PUR", "1")
+        Assert.Equal("1", frm.vochno.Text)
+        Assert.Equal("Acme Supplies", frm.prtyname.Text)
+        Assert.Equal("Paracetamol 500mg", Cell(frm, 0, "itemdesc"))
+        Assert.Equal(151.25, Val(frm.nnetamnt.Text))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Sub AccessRights_EnableNewEditDeleteAndPrint()
+        Dim frm = OpenScreen()
+        EnterPurchase(frm)
+        frm.cmdSav.PerformClick()
+        frm.Close()
+        For Each access In {"1000", "0100", "0010", "0001"}
+            frm = Reopen("PUR", "1", access)
+            Assert.Equal(access, String.Concat({frm.cmdNew, frm.cmdEdt, frm.cmdDel, frm.cmdPrint}.Select(Function(b) If(b.Enabled, "1", "0"))))
+            frm.Close()
+        Next
+    End Sub
+
+    <Fact>
+    Sub Close_ByButtonAndBothExitItems()
+        Dim frm = OpenScreen()
+        frm.cmdExt.PerformClick()
+        Assert.True(frm.IsDisposed)
+        frm = Reopen("PUR", "")
+        frm.ExitToolStripMenuItem.PerformClick()
+        Assert.True(frm.IsDisposed)
+        frm = Reopen("PUR", "")
+        frm.ExitToolStripMenuItem2.PerformClick()
+        Assert.True(frm.IsDisposed)
+    End Sub
+
 End Class
