@@ -11,28 +11,29 @@ Public Class DataGridViewNumericTextBoxColumn
 
 End Class
 
+' The cell filters the keys of the grid's editing text box while it is the one being edited.
 Public Class DataGridViewNumericTextBoxCell
     Inherits DataGridViewTextBoxCell
 
-    Public Overrides ReadOnly Property EditType As Type
-        Get
-            Return GetType(DataGridViewNumericTextBoxEditingControl)
-        End Get
-    End Property
+    Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        RemoveHandler DataGridView.EditingControl.KeyPress, AddressOf EditingControl_KeyPress
+        AddHandler DataGridView.EditingControl.KeyPress, AddressOf EditingControl_KeyPress
+    End Sub
 
-End Class
+    Public Overrides Sub DetachEditingControl()
+        RemoveHandler DataGridView.EditingControl.KeyPress, AddressOf EditingControl_KeyPress
+        MyBase.DetachEditingControl()
+    End Sub
 
-Public Class DataGridViewNumericTextBoxEditingControl
-    Inherits DataGridViewTextBoxEditingControl
-
-    Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-        Dim col As DataGridViewNumericTextBoxColumn = EditingControlDataGridView.Columns(EditingControlDataGridView.CurrentCell.ColumnIndex)
+    Private Shared Sub EditingControl_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        Dim box As TextBox = sender
+        Dim col As DataGridViewNumericTextBoxColumn = CType(sender, IDataGridViewEditingControl).EditingControlDataGridView.CurrentCell.OwningColumn
         If Char.IsDigit(e.KeyChar) Or Char.IsControl(e.KeyChar) Then
-        ElseIf e.KeyChar = "."c And col.AllowDecimal And Not Me.Text.Remove(Me.SelectionStart, Me.SelectionLength).Contains(".") Then
+        ElseIf e.KeyChar = "."c And col.AllowDecimal And Not box.Text.Remove(box.SelectionStart, box.SelectionLength).Contains(".") Then
         Else
             e.Handled = True
         End If
-        MyBase.OnKeyPress(e)
     End Sub
 
 End Class

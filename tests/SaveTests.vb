@@ -76,4 +76,12 @@ Public Class SaveTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Sub Database_AFailingSelectGivesNoRowsAndAFailingStatementItsMessage()
+        OpenScreen().Close()
+        Assert.Equal(0, getdata(dsnCompType, dsnCompStr, "select * from nosuchtable").Rows.Count)
+        Assert.Contains("nosuchtable", exec_sql(dsnCompType, dsnCompStr, "update nosuchtable set a=1"))
+        Assert.False(check_tranexist(dsnCompType, dsnCompStr, "glmast", "vochno='1'"))
+    End Sub
+
 End Class
