@@ -48,6 +48,14 @@ Module Helpers
         frm.cartamnt.Text = "20"
     End Sub
 
+    ' Opens the screen on a saved purchase, voucher 1, in view mode.
+    Function OpenSaved() As POUpdtPUR
+        Dim frm = OpenScreen()
+        EnterPurchase(frm)
+        frm.cmdSav.PerformClick()
+        Return frm
+    End Function
+
     Function Sql(ByVal mQuery As String, ByVal ParamArray values() As Object) As DataTable
         Return getdata(dsnCompType, dsnCompStr, mQuery, values)
     End Function

@@ -20,11 +20,8 @@ Public Class StartTests
 
     <Fact>
     Sub LinkedDocument_OpensWithTheVoucherLoaded()
-        Dim frm = OpenScreen()
-        EnterPurchase(frm)
-        frm.cmdSav.PerformClick()
-        frm.Close()
-        frm = Reopen("PUR", "1")
+        OpenSaved().Close()
+        Dim frm = Reopen("PUR", "1")
         Assert.Equal("1", frm.vochno.Text)
         Assert.Equal("Acme Supplies", frm.prtyname.Text)
         Assert.Equal("Paracetamol 500mg", Cell(frm, 0, "itemdesc"))
@@ -34,12 +31,9 @@ Public Class StartTests
 
     <Fact>
     Sub AccessRights_EnableNewEditDeleteAndPrint()
-        Dim frm = OpenScreen()
-        EnterPurchase(frm)
-        frm.cmdSav.PerformClick()
-        frm.Close()
+        OpenSaved().Close()
         For Each access In {"1000", "0100", "0010", "0001"}
-            frm = Reopen("PUR", "1", access)
+            Dim frm = Reopen("PUR", "1", access)
             Assert.Equal(access, String.Concat({frm.cmdNew, frm.cmdEdt, frm.cmdDel, frm.cmdPrint}.Select(Function(b) If(b.Enabled, "1", "0"))))
             frm.Close()
         Next

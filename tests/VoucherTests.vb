@@ -2,14 +2,6 @@
 ' switching the branch.
 Public Class VoucherTests
 
-    ' Opens the screen on a saved purchase, voucher 1.
-    Shared Function OpenSaved() As POUpdtPUR
-        Dim frm = OpenScreen()
-        EnterPurchase(frm)
-        frm.cmdSav.PerformClick()
-        Return frm
-    End Function
-
     <Fact>
     Sub Find_LoadsThePickedVoucherAndEscKeepsTheCurrent()
         Dim frm = OpenSaved()
