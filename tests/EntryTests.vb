@@ -44,4 +44,16 @@ Public Class EntryTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Sub Cartage_OnLinesWithoutAmountGoesWholeToTheLastLine()
+        Dim frm = OpenScreen()
+        frm.cmdNew.PerformClick()
+        frm.BAdd1.PerformClick()
+        frm.BAdd1.PerformClick()
+        frm.cartamnt.Text = "20"
+        Assert.Equal({0.0, 20.0}, {Val(Cell(frm, 0, "othramnt")), Val(Cell(frm, 1, "othramnt"))})
+        Assert.Equal(20.0, Val(frm.nnetamnt.Text))
+        frm.Close()
+    End Sub
+
 End Class

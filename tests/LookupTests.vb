@@ -21,8 +21,14 @@ Public Class LookupTests
         exec_sql(dsnCompType, dsnCompStr, "insert into ictraninw(brancode,itemcode,itembatchno,mrprate,expdate,batchid,sysbatchid,costqty,costrate,iscancel) values(1,1,'B7',30,'20271130','1_20271130','1_X',10,12.5,0)")
         frm.cmdNew.PerformClick()
         frm.BAdd1.PerformClick()
-        Answer(Pick("locacode", "1"), Pick("itemcode", "2"), Pick("itemcode", "1"), Pick("itembatchno", "B7"))
+        Dim stores As String = ""
+        Answer(Sub(f)
+                   stores = String.Join(",", CType(f, MasterHelp).DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value))
+                   Pick("locacode", "1")(f)
+               End Sub, Pick("itemcode", "2"), Pick("itemcode", "1"), Pick("itembatchno", "B7"))
         ClickCell(frm, 0, "h_locacode")
+        ' The list holds the branch's open stores only.
+        Assert.Equal("1,2", stores)
         Assert.Equal("Main Store", Cell(frm, 0, "locadesc"))
         EditCell(frm, 0, "itemcode", "?")
         Assert.Equal("Bandage Roll|PCS|10", String.Join("|", Cell(frm, 0, "itemdesc"), Cell(frm, 0, "pkngunit"), Cell(frm, 0, "staxpct")))
