@@ -56,12 +56,8 @@ Module Helpers
         Return frm
     End Function
 
-    Function Sql(ByVal mQuery As String, ByVal ParamArray values() As Object) As DataTable
-        Return getdata(dsnCompType, dsnCompStr, mQuery, values)
-    End Function
-
-    Function Scalar(ByVal mQuery As String, ByVal ParamArray values() As Object) As String
-        Return CStr(Sql(mQuery, values).Rows(0).Item(0))
+    Function Scalar(ByVal mQuery As String) As String
+        Return CStr(getdata(dsnCompType, dsnCompStr, mQuery).Rows(0).Item(0))
     End Function
 
     ' Queues answers for the next modal dialogs, one each, in the order they open. A dialog that
