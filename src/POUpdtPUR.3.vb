@@ -90,6 +90,7 @@ Partial Public Class POUpdtPUR
             mQuery = mQuery & "invdisca=" & Val(invdisca.Text) & ","
             mQuery = mQuery & "invdiscp=" & Val(invdiscp.Text) & ","
             mQuery = mQuery & "remarks='" & Trim(Replace(remarks.Text, "'", "")) & "',"
+            mQuery = mQuery & "refno=@p0,"
             mQuery = mQuery & "vochseqno=21,"
             mQuery = mQuery & "salesamnt=" & Val(nnetamnt.Text) & ","
             mQuery = mQuery & "iscancel=0,cancuser='',cancdttm='',"
@@ -97,7 +98,7 @@ Partial Public Class POUpdtPUR
             mQuery = mQuery & "updtdttm='" & Format(Now, "yyyy/MM/dd hh:mm") & "' "
             mQuery = mQuery & "where brancode=" & Val(brancode.Text) & " and vochtype='" & SqlText(vochtype.Text) & "' "
             mQuery = mQuery & "and vochno='" & SqlText(vochno.Text) & "' "
-            mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
+            mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery, Trim(refno.Text))
             If Len(Trim(mErrMessage)) > 0 Then
                 MsgBox(mErrMessage)
                 Exit Sub

@@ -7,6 +7,7 @@ Public Class SaveTests
         Dim frm = OpenScreen()
         EnterPurchase(frm)
         frm.invdiscp.Text = "20"
+        frm.refno.Text = "INV-'88"
         Assert.Equal("Acme Supplies", frm.prtyname.Text)
         Assert.Equal("555-0101", frm.telno.Text)
         frm.cmdSav.PerformClick()
@@ -21,6 +22,10 @@ Public Class SaveTests
         ' The stock account takes the cost, the vendor the bill less cartage, the cartage account the rest.
         Assert.Equal("1001:125.00-0.00 2001:0.00-105.00 3001:0.00-20.00", Scalar("select group_concat(acctcode,':',debit,'-',credit order by acctcode separator ' ') from gltran where vochno='1'"))
         Assert.Equal(1, frm.DataGridView1.Rows.Count)
+        Assert.Equal("INV-'88", Scalar("select refno from glmast where vochno='1'"))
+        frm.Close()
+        frm = Reopen("PUR", "1")
+        Assert.Equal("INV-'88", frm.refno.Text)
         frm.Close()
     End Sub
 
