@@ -31,7 +31,7 @@ Public Module CommFunctions
 
     ' The next voucher number of the branch and type: "1", "2", ... cancelled vouchers keep theirs.
     Public Function ChckGLVno(ByVal mDate As Date, ByVal mVochType As String, ByVal mBranCode As String) As String
-        Dim tbl As DataTable = getdata(dsnCompType, dsnCompStr, "select ifnull(max(cast(vochno as unsigned)),0)+1 as vochno from glmast where brancode=@p0 and vochtype=@p1", Val(mBranCode), mVochType)
+        Dim tbl As DataTable = getdata(dsnCompType, dsnCompStr, "select ifnull(max(cast(vochno as unsigned)),0)+1 as vochno from glmast" & sYearTag & " where brancode=@p0 and vochtype=@p1", Val(mBranCode), mVochType)
         If tbl.Rows.Count <= 0 Then Return ""
         Return CStr(tbl.Rows(0).Item("vochno"))
     End Function
@@ -43,8 +43,8 @@ Public Module CommFunctions
         Dim mast, cost, setup As DataTable
         Dim mSign As Integer = IIf(mVochType = "PUR", 1, -1)
         RemoveGLLink(mBranCode, mVochType, mVochNo)
-        mast = getdata(dsnCompType, dsnCompStr, "select * from glmast where brancode=@p0 and vochtype=@p1 and vochno=@p2", Val(mBranCode), mVochType, mVochNo)
-        cost = getdata(dsnCompType, dsnCompStr, "select ifnull(sum(itemconsprice),0) as cost from ictran where (iscancel is null or iscancel<=0) and brancode=@p0 and vochtype=@p1 and vochno=@p2", Val(mBranCode), mVochType, mVochNo)
+        mast = getdata(dsnCompType, dsnCompStr, "select * from glmast" & sYearTag & " where brancode=@p0 and vochtype=@p1 and vochno=@p2", Val(mBranCode), mVochType, mVochNo)
+        cost = getdata(dsnCompType, dsnCompStr, "select ifnull(sum(itemconsprice),0) as cost from ictran" & sYearTag & " where (iscancel is null or iscancel<=0) and brancode=@p0 and vochtype=@p1 and vochno=@p2", Val(mBranCode), mVochType, mVochNo)
         setup = getdata(dsnCompType, dsnCompStr, "select * from adsetup")
         If mast.Rows.Count <= 0 Or cost.Rows.Count <= 0 Or setup.Rows.Count <= 0 Then
             mErrMessage = "No voucher, cost or adsetup row to post"
@@ -62,7 +62,7 @@ Public Module CommFunctions
     ' One gltran line: a positive amount is a debit, a negative one a credit.
     Private Sub PostGLLine(ByVal mBranCode As String, ByVal mVochType As String, ByVal mVochNo As String, ByVal mVochDate As Object, ByVal mAcctCode As Object, ByVal mAmount As Double)
         Dim mMessage As String
-        mMessage = exec_sql(dsnCompType, dsnCompStr, "insert into gltran(brancode,vochtype,vochno,vochdate,acctcode,debit,credit,iscancel) values(@p0,@p1,@p2,@p3,@p4,@p5,@p6,0)",
+        mMessage = exec_sql(dsnCompType, dsnCompStr, "insert into gltran" & sYearTag & "(brancode,vochtype,vochno,vochdate,acctcode,debit,credit,iscancel) values(@p0,@p1,@p2,@p3,@p4,@p5,@p6,0)",
                             Val(mBranCode), mVochType, mVochNo, mVochDate, mAcctCode, Math.Round(Math.Max(mAmount, 0), 2), Math.Round(Math.Max(-mAmount, 0), 2))
         If Len(mMessage) > 0 Then mErrMessage = mMessage
     End Sub
@@ -70,7 +70,7 @@ Public Module CommFunctions
     ' Removes the voucher's posting from gltran.
     Public Sub RemoveGLLink(ByVal mBranCode As String, ByVal mVochType As String, ByVal mVochNo As String)
         Dim mMessage As String
-        mMessage = exec_sql(dsnCompType, dsnCompStr, "delete from gltran where brancode=@p0 and vochtype=@p1 and vochno=@p2", Val(mBranCode), mVochType, mVochNo)
+        mMessage = exec_sql(dsnCompType, dsnCompStr, "delete from gltran" & sYearTag & " where brancode=@p0 and vochtype=@p1 and vochno=@p2", Val(mBranCode), mVochType, mVochNo)
         If Len(mMessage) > 0 Then mErrMessage = mMessage
     End Sub
 

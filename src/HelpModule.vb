@@ -17,7 +17,7 @@ Public Module HelpModule
             Case "brancode"
                 mQuery = "select brancode,brandesc from adbranches order by brancode"
             Case "vochno"
-                mQuery = "select vochno,vochdate,prtyname from glmast where brancode=@p0 and vochtype=@p1 order by vochno"
+                mQuery = "select vochno,vochdate,prtyname from glmast" & sYearTag & " where brancode=@p0 and vochtype=@p1 order by vochno"
             Case Else
                 Return ""
         End Select

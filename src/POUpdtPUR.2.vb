@@ -265,6 +265,7 @@ Partial Public Class POUpdtPUR
             End If
             misErrors = vbEmpty
             mErrMessage = ""
+            BeginTran(dsnCompStr)
             Me.mQuery = "Update ictran" & sYearTag & " set "
             Me.mQuery &= "iscancel=1 "
             Me.mQuery &= "where brancode=" & Val(Me.brancode.Text) & " and vochtype='" & Replace(Me.vochtype.Text, "'", "''") & "' and vochno='" & Replace(Me.vochno.Text, "'", "''") & "' "
@@ -324,6 +325,7 @@ Partial Public Class POUpdtPUR
 
 
             Call RemoveGLLink(Me.brancode.Text, Me.vochtype.Text, Me.vochno.Text)
+            mErrMessage = EndTran(mErrMessage)
 
 
             If Len(Trim(mErrMessage)) > 0 Then

@@ -56,22 +56,24 @@ Partial Public Class POUpdtPUR
             vochno.Text = ChckGLVno(vochdate.Value, vochtype.Text, brancode.Text)
         End If
         '-----------------------
+        BeginTran(dsnCompStr)
         mQuery = "brancode=" & Val(brancode.Text) & " and  vochtype='" & SqlText(Trim(vochtype.Text)) & "' "
         mQuery = mQuery & "and vochno='" & SqlText(Trim(vochno.Text)) & "' "
-        mnewRec = check_tranexist(dsnCompType, dsnCompStr, "glmast", mQuery)
+        mnewRec = check_tranexist(dsnCompType, dsnCompStr, "glmast" & sYearTag, mQuery)
         If mnewRec = True Then
         Else
-            mQuery = "Insert Into glmast(brancode,vochtype,vochno,"
+            mQuery = "Insert Into glmast" & sYearTag & "(brancode,vochtype,vochno,"
             mQuery = mQuery & "iscancel,cancuser,cancdttm,entruser,entrdttm) "
             mQuery = mQuery & "Values(" & Val(brancode.Text) & ",'" & SqlText(vochtype.Text) & "',"
             mQuery = mQuery & "'" & SqlText(Trim(vochno.Text)) & "',"
-            mQuery = mQuery & "0,'','','" & sUserId & "','" & Format(Now, "yyyyMMdd hh:mm") & "'"
+            mQuery = mQuery & "0,'','','" & sUserId & "','" & Format(Now, "yyyyMMdd HH:mm") & "'"
             mQuery = mQuery & ")"
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
             If Len(Trim(mErrMessage)) <= 0 Then
                 CurRec = vbNull
             Else
                 MsgBox(mQuery & " - " & mErrMessage)
+                EndTran(mErrMessage)
                 Exit Sub
             End If
         End If
@@ -95,12 +97,13 @@ Partial Public Class POUpdtPUR
             mQuery = mQuery & "salesamnt=" & Val(nnetamnt.Text) & ","
             mQuery = mQuery & "iscancel=0,cancuser='',cancdttm='',"
             mQuery = mQuery & "updtuser='" & sUserId & "',"
-            mQuery = mQuery & "updtdttm='" & Format(Now, "yyyy/MM/dd hh:mm") & "' "
+            mQuery = mQuery & "updtdttm='" & Format(Now, "yyyy/MM/dd HH:mm") & "' "
             mQuery = mQuery & "where brancode=" & Val(brancode.Text) & " and vochtype='" & SqlText(vochtype.Text) & "' "
             mQuery = mQuery & "and vochno='" & SqlText(vochno.Text) & "' "
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery, Trim(refno.Text))
             If Len(Trim(mErrMessage)) > 0 Then
                 MsgBox(mErrMessage)
+                EndTran(mErrMessage)
                 Exit Sub
             End If
         End If
@@ -110,6 +113,7 @@ Partial Public Class POUpdtPUR
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
             If Len(Trim(mErrMessage)) > 0 Then
                 MsgBox(mErrMessage)
+                EndTran(mErrMessage)
                 Exit Sub
             End If
         End If
@@ -160,19 +164,18 @@ Partial Public Class POUpdtPUR
                 If Val(DataGridView1.Rows(i).Cells("qty").Value) <= 0 Then Continue For
                 mtranno = mtranno + 1
                 ''''''''''''''''''''''''''''''''''
-                xitembatchID = Trim(DataGridView1.Rows(i).Cells("itemcode").Value) & "_" & Trim(DataGridView1.Rows(i).Cells("expdate").Value)
+                xitembatchID = Trim(DataGridView1.Rows(i).Cells("itemcode").Value) & "_" & Trim(DataGridView1.Rows(i).Cells("expdate").Value & "")
                 mSysBatchId = ""
                 If IsDBNull(DataGridView1.Rows(i).Cells("sysbatchid").Value) = True Then
-                    mSysBatchId = Trim(DataGridView1.Rows(i).Cells("itemcode").Value) & "_" & Format(Now, "yyyyMMddhhmmss")
+                    mSysBatchId = Trim(DataGridView1.Rows(i).Cells("itemcode").Value) & "_" & Format(Now, "yyyyMMddHHmmss")
                 Else
                     If Len(Trim(DataGridView1.Rows(i).Cells("sysbatchid").Value)) <= 0 Then
-                        mSysBatchId = Trim(DataGridView1.Rows(i).Cells("itemcode").Value) & "_" & Format(Now, "yyyyMMddhhmmss")
+                        mSysBatchId = Trim(DataGridView1.Rows(i).Cells("itemcode").Value) & "_" & Format(Now, "yyyyMMddHHmmss")
                     Else
                         mSysBatchId = Trim(DataGridView1.Rows(i).Cells("sysbatchid").Value)
                     End If
                 End If
                 ''''''''''''''''''''''''''''''''''''
-                mtranno = mtranno + 1
                 mErrMessage = ""
                 mTranQuery = ""
                 mTranQuery = mTranQuery & "Insert Into ictran" & sYearTag & "(brancode,vochtype,vochno,tranno,"
@@ -299,6 +302,7 @@ Partial Public Class POUpdtPUR
                 mErrMessage = exec_sql(dsnCompType, dsnCompStr, mTranQuery)
                 If Len(Trim(mErrMessage)) > 0 Then
                     MsgBox(mErrMessage)
+                    EndTran(mErrMessage)
                     Exit Sub
                 End If
             Next
@@ -310,11 +314,13 @@ Partial Public Class POUpdtPUR
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
             If Len(Trim(mErrMessage)) > 0 Then
                 MsgBox(mErrMessage)
+                EndTran(mErrMessage)
                 Exit Sub
             End If
         End If
         If Len(Trim(mErrMessage)) > 0 Then
             MsgBox(mErrMessage)
+            EndTran(mErrMessage)
         Else
             mQuery = "delete from ictraninw where brancode=" & Val(brancode.Text) & " and "
             mQuery = mQuery & "sysbatchid in("
@@ -351,6 +357,7 @@ Partial Public Class POUpdtPUR
                 MsgBox(mErrMessage)
             End If
             GenrGLLink(brancode.Text, vochtype.Text, vochno.Text)
+            mErrMessage = EndTran(mErrMessage)
             '-----------------------
             If Len(Trim(mErrMessage)) > 0 Then
                 misErrors = misErrors + 1

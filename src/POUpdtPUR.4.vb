@@ -102,8 +102,9 @@ Partial Public Class POUpdtPUR
 
     Private Sub corrcode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles corrcode.LostFocus
         If AddMode < 1 Then GoTo SkipCheckKey
-        ' Only the name is cleared up front. Address and phone keep their old text when the code
-        ' matches no account.
+        ' Only the name is cleared up front. A code that matches no account also clears address and
+        ' phone, and is refused with a message. Focus is not put back: a Focus call inside LostFocus
+        ' raises LostFocus again, and the message would repeat without end.
         prtyname.Text = ""
         Dim mDt As DataTable
         If Len(Trim(corrcode.Text)) Then
@@ -115,10 +116,10 @@ Partial Public Class POUpdtPUR
                 prtyname.Text = IIf(IsDBNull(mDt.Rows(0).Item("acctdesc")), "", mDt.Rows(0).Item("acctdesc"))
                 address.Text = IIf(IsDBNull(mDt.Rows(0).Item("address")), "", mDt.Rows(0).Item("address"))
                 telno.Text = IIf(IsDBNull(mDt.Rows(0).Item("telno")), "", mDt.Rows(0).Item("telno"))
+            Else
+                address.Text = "" : telno.Text = ""
+                MsgBox("Invalid Code, Please re-enter correct one!")
             End If
-        ElseIf Len(Trim(corrcode.Text)) <> 0 And AddMode >= 1 Then
-            MsgBox("Invalid Code, Please re-enter correct one!")
-            corrcode.Focus()
         End If
 SkipCheckKey:
     End Sub

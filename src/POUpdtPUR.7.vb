@@ -466,10 +466,8 @@ Partial Public Class POUpdtPUR
 
 
                                     If Len(Trim(pickdatebatch)) > 0 Then
-                                        ' The stored expiry is taken as yyyymmdd and written as
-                                        ' yyyy-mm-dd. A shorter value gives short or empty pieces
-                                        ' around the dashes.
-                                        pickdatebatch = Mid(pickdatebatch, 1, 4) & "-" & Mid(pickdatebatch, 5, 2) & "-" & Mid(pickdatebatch, 7, 2)
+                                        ' The stored expiry is yyyymmdd, the form the date picker
+                                        ' and the stock panel give the cell, and is kept as it is.
                                         DataGridView1.CurrentRow.Cells("expdate").Value = pickdatebatch
                                     End If
 
@@ -491,11 +489,14 @@ Partial Public Class POUpdtPUR
                                 If IsDBNull(batchvar.Rows(0).Item("costrate")) Then
                                 Else
 
-                                    ' The batch cost rate replaces whatever rate the row held.
-                                    ' This branch does not rerun the amount chain, so amount and
-                                    ' the values after it keep the old rate until another edit
-                                    ' recalculates them.
+                                    ' The batch cost rate replaces whatever rate the row held,
+                                    ' and the amount chain is rerun at the new rate.
                                     DataGridView1.CurrentRow.Cells("rate").Value = Val(batchvar.Rows(0).Item("costrate"))
+                                    DataGridView1.CurrentRow.Cells("amount").Value = Round(Val(DataGridView1.CurrentRow.Cells("qty").Value) * Val(DataGridView1.CurrentRow.Cells("rate").Value), 2)
+                                    DataGridView1.CurrentRow.Cells("discamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("discpct").Value), 100), 0)
+                                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
+                                    DataGridView1.CurrentRow.Cells("netamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
+                                    DataGridView1.CurrentRow.Cells("itemconsprice").Value = Round(Val(DataGridView1.CurrentRow.Cells("netamnt").Value) + Val(DataGridView1.CurrentRow.Cells("othramnt").Value), 2)
 
                                 End If
 

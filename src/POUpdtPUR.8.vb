@@ -128,8 +128,8 @@ Partial Public Class POUpdtPUR
 
     Private Sub ShowStock()
         Dim DtStt As DataTable
-        ' Batch stock is inward costqty minus consumed qty. A batch joined to more than one
-        ' costrate shows once per rate. Sorting is by expdate, newest first.
+        ' Batch stock is inward costqty minus consumed qty, with the batch's cost rate: its inward
+        ' cost amount over its inward qty. Sorting is by expdate, newest first.
         mQuery = "select dt.itembatchno,dt.mrprate,dt.expdate,dt.batchid,dt.sysbatchid,sum(isnull(dt.Stock,0)) as Stock,x.costrate from ("
         mQuery = mQuery & "select a.itembatchno,a.mrprate,a.expdate,a.batchid,a.sysbatchid,sum(isnull(a.costqty,0)) as Stock "
         mQuery = mQuery & "from ictraninw" & sYearTag & " a "
@@ -142,7 +142,7 @@ Partial Public Class POUpdtPUR
         mQuery = mQuery & "where (a.iscancel is null or a.iscancel<=0) and a.itemcode=" & Val(itemcode.Text) & " "
         mQuery = mQuery & "group by a.itembatchno,a.mrprate,a.expdate,a.batchid,a.sysbatchid "
         mQuery = mQuery & ") dt "
-        mQuery = mQuery & "left join ictraninw x on x.sysbatchid=dt.sysbatchid "
+        mQuery = mQuery & "left join (select sysbatchid,round(sum(isnull(costamnt,0))/sum(isnull(costqty,0)),4) as costrate from ictraninw" & sYearTag & " group by sysbatchid) x on x.sysbatchid=dt.sysbatchid "
         mQuery = mQuery & "group by dt.itembatchno,dt.mrprate,dt.expdate,dt.batchid,dt.sysbatchid,x.costrate "
         mQuery = mQuery & "order by 3 desc,1,2,4,5 "
         DtStt = getdata(dsnCompType, dsnCompStr, mQuery)
@@ -264,10 +264,10 @@ Partial Public Class POUpdtPUR
             bb = getdata(dsnCompType, dsnCompStr, mQuery)
             If bb.Rows.Count >= 1 Then
                 cartdesc.Text = IIf(IsDBNull(bb.Rows(0)("acctdesc")), "", bb.Rows(0)("acctdesc"))
+            ElseIf AddMode >= 1 Then
+                ' As for the vendor code, the focus is not put back.
+                MsgBox("Invalid Code, Please re-enter correct one!")
             End If
-        ElseIf Not (Len(Trim(cartcode.Text)) = 0) And AddMode >= 1 Then
-            MsgBox("Invalid Code, Please re-enter correct one!")
-            cartcode.Focus()
         End If
     End Sub
 
@@ -284,6 +284,7 @@ Partial Public Class POUpdtPUR
         With New ShowHTMLRpt
             .WebBrowser1.DocumentText = strHTTP
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 

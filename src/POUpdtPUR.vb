@@ -173,7 +173,7 @@ Partial Public Class POUpdtPUR
             If Len(Trim(vochno.Text)) <> 0 Then
                 '<<<<search exist doc>>>>
                 mQuery = "select a.* "
-                mQuery = mQuery & "from glmast a "
+                mQuery = mQuery & "from glmast" & sYearTag & " a "
                 mQuery = mQuery & "where "
                 ' The branch goes in unquoted through Val, so non-numeric text becomes 0; the text
                 ' fields are escaped and quoted.

@@ -20,10 +20,11 @@ Module Helpers
         Return Reopen(vochType, linkDoc)
     End Function
 
-    ' Opens the screen on the database as it is; sAccess is the user's rights.
+    ' Opens the screen on the database as it is; sAccess is the user's rights, and no year tag.
     Function Reopen(ByVal vochType As String, ByVal linkDoc As String, Optional ByVal access As String = "1111") As POUpdtPUR
         Start.SetSession({vochType, "Purchase Entry", linkDoc})
         sAccess = access
+        sYearTag = ""
         Seen.Clear() : Answers.Clear() : Answered.Clear()
         Ticker.Stop() : Ticker.Start()
         Dim frm As New POUpdtPUR

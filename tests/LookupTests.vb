@@ -12,6 +12,18 @@ Public Class LookupTests
         Raise(frm.cartcode, "OnLostFocus", EventArgs.Empty)
         Assert.Equal("2001|Acme Supplies|12 Mill Road|555-0101", String.Join("|", frm.corrcode.Text, frm.prtyname.Text, frm.address.Text, frm.telno.Text))
         Assert.Equal("3001|Cartage Paid", frm.cartcode.Text & "|" & frm.cartdesc.Text)
+        ' Leaving a field with a code that matches no account is refused, and the vendor's address
+        ' and phone go.
+        frm.cartcode.Text = "3999"
+        frm.cartcode.Focus()
+        frm.remarks.Focus()
+        frm.cartcode.Text = ""
+        frm.corrcode.Text = "2999"
+        frm.corrcode.Focus()
+        frm.remarks.Focus()
+        Assert.Equal("||", String.Join("|", frm.prtyname.Text, frm.address.Text, frm.telno.Text))
+        Dim invalid = "Invalid Code, Please re-enter correct one!"
+        Assert.Equal({"MasterHelp", "MasterHelp", invalid, invalid}, Seen)
         frm.Close()
     End Sub
 
@@ -34,8 +46,12 @@ Public Class LookupTests
         Assert.Equal("Bandage Roll|PCS|10", String.Join("|", Cell(frm, 0, "itemdesc"), Cell(frm, 0, "pkngunit"), Cell(frm, 0, "staxpct")))
         Raise(frm.DataGridView1, "OnKeyDown", New KeyEventArgs(Keys.F2))
         Assert.Equal("Paracetamol 500mg|BOX|5", String.Join("|", Cell(frm, 0, "itemdesc"), Cell(frm, 0, "pkngunit"), Cell(frm, 0, "staxpct")))
+        EditCell(frm, 0, "qty", "2")
         ClickCell(frm, 0, "h_itembatchno")
-        Assert.Equal("B7|30|2027-11-30|1_20271130|1_X|12.5", String.Join("|", Cell(frm, 0, "itembatchno"), Cell(frm, 0, "mrprate"), Cell(frm, 0, "expdate"), Cell(frm, 0, "batchid"), Cell(frm, 0, "sysbatchid"), Cell(frm, 0, "rate")))
+        Assert.Equal("B7|30|20271130|1_20271130|1_X|12.5", String.Join("|", Cell(frm, 0, "itembatchno"), Cell(frm, 0, "mrprate"), Cell(frm, 0, "expdate"), Cell(frm, 0, "batchid"), Cell(frm, 0, "sysbatchid"), Cell(frm, 0, "rate")))
+        ' The line is priced at the batch's rate: 2 x 12.50 and 5% tax.
+        Assert.Equal(25.0, Cell(frm, 0, "amount"))
+        Assert.Equal(26.25, Val(frm.nnetamnt.Text))
         Assert.Equal(4, Seen.Count)
         frm.Close()
     End Sub
@@ -73,6 +89,11 @@ Public Class LookupTests
         Raise(frm.GridStock, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 0))
         Assert.Equal("B7|20271130|1_20271130", String.Join("|", Cell(frm, 0, "itembatchno"), Cell(frm, 0, "expdate"), Cell(frm, 0, "batchid")))
         Assert.StartsWith("1_", CStr(Cell(frm, 0, "sysbatchid")))
+        ' A second inward row of the batch, at another MRP: each row counts once.
+        exec_sql(dsnCompType, dsnCompStr, "insert into ictraninw(brancode,itemcode,itembatchno,mrprate,expdate,batchid,sysbatchid,costqty,costrate,costamnt,iscancel) select brancode,itemcode,itembatchno,35,expdate,batchid,sysbatchid,5,16,80,0 from ictraninw")
+        EditCell(frm, 0, "itemcode", "1")
+        Assert.Equal(2, frm.GridStock.Rows.Count)
+        Assert.Equal("12", frm.stockqty.Text)
         frm.Close()
     End Sub
 

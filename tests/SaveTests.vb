@@ -30,6 +30,34 @@ Public Class SaveTests
     End Sub
 
     <Fact>
+    Sub Save_TakesALineWhoseExpiryIsCleared()
+        Dim frm = OpenScreen()
+        EnterPurchase(frm)
+        ' A cleared cell holds the grid's null value.
+        frm.DataGridView1.Rows(0).Cells("expdate").Value = DBNull.Value
+        frm.cmdSav.PerformClick()
+        Assert.Equal("1", frm.vochno.Text)
+        Assert.Equal("|1_", Scalar("select concat(expdate,'|',batchid) from ictran where vochno='1'"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Sub Save_WritesAYearTaggedCompanyIntoItsYearTables()
+        Dim frm = OpenScreen()
+        For Each table In {"glaccts", "glmast", "gltran", "icitems", "icloca", "ictran", "ictraninw", "ictrancns"}
+            exec_sql(dsnCompType, dsnCompStr, "drop table if exists " & table & "_y; create table " & table & "_y like " & table & "; insert into " & table & "_y select * from " & table)
+        Next
+        sYearTag = "_y"
+        EnterPurchase(frm)
+        frm.cmdSav.PerformClick()
+        Assert.Empty(Seen)
+        Assert.Equal("1", frm.vochno.Text)
+        Assert.Equal("2001|151.25", Scalar("select concat(corrcode,'|',salesamnt) from glmast_y where vochno='1'"))
+        Assert.Equal("0|3", Scalar("select concat((select count(*) from glmast),'|',(select count(*) from gltran_y))"))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Sub Save_RefusesEachCheckWithItsMessage()
         Dim frm = OpenScreen()
         frm.cmdNew.PerformClick()

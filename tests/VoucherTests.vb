@@ -96,6 +96,21 @@ Public Class VoucherTests
     End Sub
 
     <Fact>
+    Sub Delete_RefusedByTheDatabaseLeavesTheVoucherWhole()
+        Dim frm = OpenSaved()
+        exec_sql(dsnCompType, dsnCompStr, "create trigger glmast_readonly before update on glmast for each row signal sqlstate '45000' set message_text='glmast is read-only'")
+        Try
+            Answer(Click("Yes"))
+            frm.cmdDel.PerformClick()
+        Finally
+            exec_sql(dsnCompType, dsnCompStr, "drop trigger glmast_readonly")
+        End Try
+        Assert.Equal({"Are You Sure, Cancel this document ?", "Cancellation Failed ...... glmast is read-only"}, Seen)
+        Assert.Equal("0|0|3|1", Scalar("select concat((select max(iscancel) from glmast),'|',(select max(iscancel) from ictran),'|',(select count(*) from gltran),'|',(select count(*) from ictraninw))"))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Sub Copy_MakesANewVoucherWithTheSameLines()
         Dim frm = OpenSaved()
         frm.cmdCopy.PerformClick()
