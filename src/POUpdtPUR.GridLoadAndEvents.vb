@@ -1,9 +1,6 @@
 Imports System.Data.OleDb
 Imports MySql.Data.MySqlClient
 Imports System.Math
-Imports iTextSharp.text
-Imports iTextSharp.text.pdf
-Imports iTextSharp.text.html
 
 Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form

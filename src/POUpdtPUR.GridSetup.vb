@@ -1,8 +1,5 @@
-Imports iTextSharp.text
-Imports iTextSharp.text.pdf
 Imports System.Drawing.Printing
 Imports System.Drawing.Font
-Imports iTextSharp.text.html.HtmlTags
 
 Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,4 @@
 Imports MySql.Data.MySqlClient
-Imports MODADG
 Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form
 

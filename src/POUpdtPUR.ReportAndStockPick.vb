@@ -1,4 +1,3 @@
-Imports MyGeneral_Lib
 Imports MySql.Data.MySqlClient
 Imports System.Text
 
