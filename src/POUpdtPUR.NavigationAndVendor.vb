@@ -124,7 +124,7 @@ Partial Public Class POUpdtPUR
 SkipCheckKey:
     End Sub
 
-    Private Sub OEUpdtSLS_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub POUpdtPUR_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         On Error Resume Next
         TabControl1.Width = Panel2.Width - 5
         TabControl1.Height = Panel2.Height - 5

@@ -271,7 +271,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdPrintSLS_Click(sender As System.Object, e As System.EventArgs) Handles cmdPrint.Click
+    Private Sub cmdPrint_Click(sender As System.Object, e As System.EventArgs) Handles cmdPrint.Click
         Dim strHTTP As String
         TabControl1.SelectedTab = TabPage1
         Me.Cursor = Cursors.AppStarting

@@ -85,7 +85,7 @@ Partial Public Class POUpdtPUR
         InitializeComponent()
     End Sub
 
-    Private Sub OEUpdtSLS_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub POUpdtPUR_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim loca As DataTable
         Dim tbl As DataTable
         Dim RelDate As String
