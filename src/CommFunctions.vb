@@ -7,10 +7,6 @@ Public Module CommFunctions
         Return mNum / mDen
     End Function
 
-    Public Function Calc_Divide(ByVal mNum As Double, ByVal mDen As Double) As Double
-        Return calcDiv(mNum, mDen)
-    End Function
-
     ' The icloca row of a store; a blank branch finds the store in any branch.
     Public Function GetICLoca(ByVal mBranCode As String, ByVal mLocaCode As Double) As DataTable
         Dim mQuery As String = "select * from icloca where locacode=@p0 "

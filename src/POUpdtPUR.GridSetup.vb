@@ -13,8 +13,8 @@ Partial Public Class POUpdtPUR
     ''' </summary>
     Private Sub SetupGridView1()
 
-        Dim colHeader1 As New DataGridViewTextBoxColumn 'tranno
-        With colHeader1
+        Dim colTranno As New DataGridViewTextBoxColumn
+        With colTranno
             .HeaderText = "#."
             .Name = "tranno"
             ' DataPropertyName must match a field name in the bound data source, or the column
@@ -35,8 +35,8 @@ Partial Public Class POUpdtPUR
         End With
 
 
-        Dim colHeader3 As New DataGridViewTextBoxColumn 'locacode
-        With colHeader3
+        Dim colLocacode As New DataGridViewTextBoxColumn
+        With colLocacode
             .HeaderText = "Store Id"
             .Name = "locacode"
             .DataPropertyName = "locacode"
@@ -51,8 +51,8 @@ Partial Public Class POUpdtPUR
         End With
 
 
-        Dim colHeader4a As New DataGridViewButtonColumn
-        With colHeader4a
+        Dim colLocacodeHelp As New DataGridViewButtonColumn
+        With colLocacodeHelp
             .HeaderText = ">"
             .Name = "h_locacode"
             .DataPropertyName = "_locacode"
@@ -69,8 +69,8 @@ Partial Public Class POUpdtPUR
             .Visible = True
         End With
 
-        Dim colHeader11 As New DataGridViewTextBoxColumn 'locadesc
-        With colHeader11
+        Dim colLocadesc As New DataGridViewTextBoxColumn
+        With colLocadesc
             .HeaderText = "StoreName"
             .ValueType = GetType(System.String)
             .Name = "locadesc"
@@ -84,8 +84,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.BackColor = Color.Lavender
         End With
 
-        Dim colHeader12 As New DataGridViewTextBoxColumn 'itemcode
-        With colHeader12
+        Dim colItemcode As New DataGridViewTextBoxColumn
+        With colItemcode
             .HeaderText = "ItemCode"
             .Name = "itemcode"
             .DataPropertyName = "itemcode"
@@ -98,8 +98,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         End With
 
-        Dim colHeader13a As New DataGridViewButtonColumn
-        With colHeader13a
+        Dim colItemcodeHelp As New DataGridViewButtonColumn
+        With colItemcodeHelp
             .HeaderText = ">"
             .Text = ">"
             .Name = "h_itemcode"
@@ -113,8 +113,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         End With
 
-        Dim colHeader14 As New DataGridViewTextBoxColumn 'itemdesc
-        With colHeader14
+        Dim colItemdesc As New DataGridViewTextBoxColumn
+        With colItemdesc
             .HeaderText = "Description"
             .ValueType = GetType(System.String)
             .Name = "itemdesc"
@@ -128,8 +128,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.BackColor = Color.Lavender
         End With
 
-        Dim colHeader41 As New DataGridViewTextBoxColumn 'pkngunit
-        With colHeader41
+        Dim colPkngunit As New DataGridViewTextBoxColumn
+        With colPkngunit
             .HeaderText = "Unit"
             .ValueType = GetType(System.String)
             .Name = "pkngunit"
@@ -143,8 +143,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.BackColor = Color.Lavender
         End With
 
-        Dim colHeader42 As New DataGridViewTextBoxColumn 'itemexpiry
-        With colHeader42
+        Dim colItemexpiry As New DataGridViewTextBoxColumn
+        With colItemexpiry
             .HeaderText = "EXPIRY_TYPE"
             .ValueType = GetType(System.String)
             .Name = "itemexpiry"
@@ -158,8 +158,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.BackColor = Color.Lavender
         End With
 
-        Dim colHeader15 As New DataGridViewTextBoxColumn 'itembatchno
-        With colHeader15
+        Dim colItembatchno As New DataGridViewTextBoxColumn
+        With colItembatchno
             .HeaderText = "Item Batch No."
             .ValueType = GetType(System.String)
             .Name = "itembatchno"
@@ -172,8 +172,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         End With
 
-        Dim colHeader16a As New DataGridViewButtonColumn
-        With colHeader16a
+        Dim colItembatchnoHelp As New DataGridViewButtonColumn
+        With colItembatchnoHelp
             .HeaderText = ">"
             .Text = ">"
             .Name = "h_itembatchno"
@@ -187,8 +187,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         End With
 
-        Dim colHeader26 As New DataGridViewNumericTextBoxColumn 'mrprate
-        With colHeader26
+        Dim colMrprate As New DataGridViewNumericTextBoxColumn
+        With colMrprate
             .HeaderText = "@MRP Rate"
             .Name = "mrprate"
             .DataPropertyName = "mrprate"
@@ -211,8 +211,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Format = "#,##0.0000"
         End With
 
-        Dim colHeader17 As New DataGridViewTextBoxColumn 'expdate
-        With colHeader17
+        Dim colExpdate As New DataGridViewTextBoxColumn
+        With colExpdate
             .HeaderText = "ExpiryDate"
             .Name = "expdate"
             .DataPropertyName = "expdate"
@@ -227,8 +227,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         End With
 
-        Dim colHeader18b As New DataGridViewButtonColumn
-        With colHeader18b
+        Dim colExpdateHelp As New DataGridViewButtonColumn
+        With colExpdateHelp
             .HeaderText = ">"
             .Text = ">"
             .Name = "h_expdate"
@@ -242,8 +242,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         End With
 
-        Dim colHeader5 As New DataGridViewTextBoxColumn 'batchid
-        With colHeader5
+        Dim colBatchid As New DataGridViewTextBoxColumn
+        With colBatchid
             .HeaderText = "BatchId"
             .ValueType = GetType(System.String)
             .Name = "batchid"
@@ -257,8 +257,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.BackColor = Color.Lavender
         End With
 
-        Dim colHeader10 As New DataGridViewTextBoxColumn 'sysbatchid
-        With colHeader10
+        Dim colSysbatchid As New DataGridViewTextBoxColumn
+        With colSysbatchid
             .HeaderText = "SysBatchId"
             .ValueType = GetType(System.String)
             .Name = "sysbatchid"
@@ -273,8 +273,8 @@ Partial Public Class POUpdtPUR
         End With
 
 
-        Dim colHeader6 As New DataGridViewNumericTextBoxColumn
-        With colHeader6
+        Dim colQty As New DataGridViewNumericTextBoxColumn
+        With colQty
             .HeaderText = "Qty"
             .Name = "qty"
             .DataPropertyName = "qty"
@@ -289,8 +289,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Format = "#,##0.0000"
         End With
 
-        Dim colHeader7 As New DataGridViewNumericTextBoxColumn
-        With colHeader7
+        Dim colRate As New DataGridViewNumericTextBoxColumn
+        With colRate
             .HeaderText = "@Rate"
             .Name = "rate"
             .DataPropertyName = "rate"
@@ -305,8 +305,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Format = "#,##0.0000"
         End With
 
-        Dim colHeader70 As New DataGridViewNumericTextBoxColumn
-        With colHeader70
+        Dim colAmount As New DataGridViewNumericTextBoxColumn
+        With colAmount
             .HeaderText = "Amount"
             .Name = "amount"
             .DataPropertyName = "amount"
@@ -324,8 +324,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Format = "#,##0.00"
         End With
 
-        Dim colHeader71 As New DataGridViewNumericTextBoxColumn
-        With colHeader71
+        Dim colDiscpct As New DataGridViewNumericTextBoxColumn
+        With colDiscpct
             .HeaderText = "Disc%"
             .Name = "discpct"
             .DataPropertyName = "discpct"
@@ -341,8 +341,8 @@ Partial Public Class POUpdtPUR
         End With
 
 
-        Dim colHeader72a As New DataGridViewNumericTextBoxColumn
-        With colHeader72a
+        Dim colDiscamnt As New DataGridViewNumericTextBoxColumn
+        With colDiscamnt
             .HeaderText = "Discount"
             .Name = "discamnt"
             .DataPropertyName = "discamnt"
@@ -357,8 +357,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Format = "#,##0.00"
         End With
 
-        Dim colHeader73 As New DataGridViewNumericTextBoxColumn
-        With colHeader73
+        Dim colStaxpct As New DataGridViewNumericTextBoxColumn
+        With colStaxpct
             .HeaderText = "STax%"
             .Name = "staxpct"
             .DataPropertyName = "staxpct"
@@ -373,8 +373,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Format = "#,##0.0000"
         End With
 
-        Dim colHeader74a As New DataGridViewNumericTextBoxColumn
-        With colHeader74a
+        Dim colStaxamnt As New DataGridViewNumericTextBoxColumn
+        With colStaxamnt
             .HeaderText = "SalesTax"
             .Name = "staxamnt"
             .DataPropertyName = "staxamnt"
@@ -390,8 +390,8 @@ Partial Public Class POUpdtPUR
         End With
 
 
-        Dim colHeader92a As New DataGridViewNumericTextBoxColumn
-        With colHeader92a
+        Dim colNetamnt As New DataGridViewNumericTextBoxColumn
+        With colNetamnt
             .HeaderText = "NetAmount"
             .Name = "netamnt"
             .DataPropertyName = "netamnt"
@@ -407,8 +407,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.BackColor = Color.Lavender
         End With
 
-        Dim colHeader91b As New DataGridViewNumericTextBoxColumn
-        With colHeader91b
+        Dim colOthramnt As New DataGridViewNumericTextBoxColumn
+        With colOthramnt
             .HeaderText = "OthrAmnt"
             .Name = "othramnt"
             .DataPropertyName = "othramnt"
@@ -424,8 +424,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.BackColor = Color.Lavender
         End With
 
-        Dim colHeader83 As New DataGridViewNumericTextBoxColumn
-        With colHeader83
+        Dim colItemconsprice As New DataGridViewNumericTextBoxColumn
+        With colItemconsprice
             .HeaderText = "ItemCostPrice"
             .Name = "itemconsprice"
             .DataPropertyName = "itemconsprice"
@@ -454,32 +454,32 @@ Partial Public Class POUpdtPUR
             ' The add order is the display order. Each ">" button column is added directly after
             ' the column it serves (store, item, batch, expiry date), so moving one without its
             ' partner separates the button from its field.
-            .Columns.Add(colHeader1)
-            .Columns.Add(colHeader3)
-            .Columns.Add(colHeader4a)
-            .Columns.Add(colHeader11)
-            .Columns.Add(colHeader12)
-            .Columns.Add(colHeader13a)
-            .Columns.Add(colHeader14)
-            .Columns.Add(colHeader41)
-            .Columns.Add(colHeader42)
-            .Columns.Add(colHeader15)
-            .Columns.Add(colHeader16a)
-            .Columns.Add(colHeader26)
-            .Columns.Add(colHeader17)
-            .Columns.Add(colHeader18b)
-            .Columns.Add(colHeader5)
-            .Columns.Add(colHeader10)
-            .Columns.Add(colHeader6)
-            .Columns.Add(colHeader7)
-            .Columns.Add(colHeader70)
-            .Columns.Add(colHeader71)
-            .Columns.Add(colHeader72a)
-            .Columns.Add(colHeader73)
-            .Columns.Add(colHeader74a)
-            .Columns.Add(colHeader92a)
-            .Columns.Add(colHeader91b)
-            .Columns.Add(colHeader83)
+            .Columns.Add(colTranno)
+            .Columns.Add(colLocacode)
+            .Columns.Add(colLocacodeHelp)
+            .Columns.Add(colLocadesc)
+            .Columns.Add(colItemcode)
+            .Columns.Add(colItemcodeHelp)
+            .Columns.Add(colItemdesc)
+            .Columns.Add(colPkngunit)
+            .Columns.Add(colItemexpiry)
+            .Columns.Add(colItembatchno)
+            .Columns.Add(colItembatchnoHelp)
+            .Columns.Add(colMrprate)
+            .Columns.Add(colExpdate)
+            .Columns.Add(colExpdateHelp)
+            .Columns.Add(colBatchid)
+            .Columns.Add(colSysbatchid)
+            .Columns.Add(colQty)
+            .Columns.Add(colRate)
+            .Columns.Add(colAmount)
+            .Columns.Add(colDiscpct)
+            .Columns.Add(colDiscamnt)
+            .Columns.Add(colStaxpct)
+            .Columns.Add(colStaxamnt)
+            .Columns.Add(colNetamnt)
+            .Columns.Add(colOthramnt)
+            .Columns.Add(colItemconsprice)
 
             ' Forces a repaint so the new columns appear at once.
             .Refresh()

@@ -300,7 +300,7 @@ Partial Public Class POUpdtPUR
                     ' edited column, so a typed amount, discount, tax or net is kept as typed.
                     DataGridView1.CurrentRow.Cells("amount").Value = Round(Val(DataGridView1.CurrentRow.Cells("qty").Value) * Val(DataGridView1.CurrentRow.Cells("rate").Value), 2)
                     DataGridView1.CurrentRow.Cells("discamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("discpct").Value), 100), 0)
-                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
+                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * calcDiv(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     DataGridView1.CurrentRow.Cells("netamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                     ' end of rate inclusion concept
                     DataGridView1.CurrentRow.Cells("itemconsprice").Value = Round(Val(DataGridView1.CurrentRow.Cells("netamnt").Value) + Val(DataGridView1.CurrentRow.Cells("othramnt").Value), 2)
@@ -401,7 +401,7 @@ Partial Public Class POUpdtPUR
                     DataGridView1.CurrentRow.Cells("amount").Value = Round(Val(DataGridView1.CurrentRow.Cells("qty").Value) * Val(DataGridView1.CurrentRow.Cells("rate").Value), 2)
                     ' Same chain as the ITEMCODE branch; change both together.
                     DataGridView1.CurrentRow.Cells("discamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("discpct").Value), 100), 0)
-                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
+                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * calcDiv(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     DataGridView1.CurrentRow.Cells("netamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                     'end
                     'End of code for creating a pctbased discamnt
@@ -494,7 +494,7 @@ Partial Public Class POUpdtPUR
                                     DataGridView1.CurrentRow.Cells("rate").Value = Val(batchvar.Rows(0).Item("costrate"))
                                     DataGridView1.CurrentRow.Cells("amount").Value = Round(Val(DataGridView1.CurrentRow.Cells("qty").Value) * Val(DataGridView1.CurrentRow.Cells("rate").Value), 2)
                                     DataGridView1.CurrentRow.Cells("discamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("discpct").Value), 100), 0)
-                                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
+                                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * calcDiv(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                                     DataGridView1.CurrentRow.Cells("netamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                                     DataGridView1.CurrentRow.Cells("itemconsprice").Value = Round(Val(DataGridView1.CurrentRow.Cells("netamnt").Value) + Val(DataGridView1.CurrentRow.Cells("othramnt").Value), 2)
 
@@ -578,7 +578,7 @@ Partial Public Class POUpdtPUR
                     'End Of negative qty.. 
                     DataGridView1.CurrentRow.Cells("amount").Value = Round(Val(DataGridView1.CurrentRow.Cells("qty").Value) * Val(DataGridView1.CurrentRow.Cells("rate").Value), 2)
                     DataGridView1.CurrentRow.Cells("discamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("discpct").Value), 100), 0)
-                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
+                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * calcDiv(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     DataGridView1.CurrentRow.Cells("netamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                     DataGridView1.CurrentRow.Cells("itemconsprice").Value = Round(Val(DataGridView1.CurrentRow.Cells("netamnt").Value) + Val(DataGridView1.CurrentRow.Cells("othramnt").Value), 2)
                     'End of the qty handler
@@ -599,7 +599,7 @@ Partial Public Class POUpdtPUR
                     'creating a pct based discamnt 
                     DataGridView1.CurrentRow.Cells("amount").Value = Round(Val(DataGridView1.CurrentRow.Cells("qty").Value) * Val(DataGridView1.CurrentRow.Cells("rate").Value), 2)
                     DataGridView1.CurrentRow.Cells("discamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("discpct").Value), 100), 0)
-                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
+                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * calcDiv(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     DataGridView1.CurrentRow.Cells("netamnt").Value = Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                     'end
                     'End of code for creating a pctbased discamnt
@@ -613,7 +613,7 @@ Partial Public Class POUpdtPUR
                     'End
 
                     'purely and simply the logic on the staxamnt is this
-                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
+                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * calcDiv(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     'End pctwise stax calculation
 
                     'purely and simply the logic on the netamnt is thus:
@@ -636,7 +636,7 @@ Partial Public Class POUpdtPUR
                     'End
 
                     'purely and simply the logic on the staxamnt is this
-                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
+                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * calcDiv(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     'End pctwise stax calculation
 
                     'purely and simply the logic on the netamnt is thus:
@@ -656,7 +656,7 @@ Partial Public Class POUpdtPUR
                     'if the discamnt is edited by the user, first th staxamnt and next the netamnt needs to be calculated
 
                     'purely and simply the logic on the staxamnt is this
-                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
+                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * calcDiv(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     'End pctwise stax calculation
 
                     'purely and simply the logic on the netamnt is thus:
@@ -676,7 +676,7 @@ Partial Public Class POUpdtPUR
                     'if the staxpct is edited by the user, first th staxamnt and next the netamnt needs to be calculated
 
                     'purely and simply the logic on the staxamnt is this
-                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
+                    DataGridView1.CurrentRow.Cells("staxamnt").Value = Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * calcDiv(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     'End pctwise stax calculation
 
                     'purely and simply the logic on the netamnt is thus:
