@@ -1,4 +1,4 @@
-' Job 3: a new purchase, its line math, totals, invoice discount and cartage shares.
+' A new purchase, its line math, totals, invoice discount and cartage shares.
 Public Class EntryTests
 
     <Fact>

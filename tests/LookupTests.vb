@@ -1,4 +1,4 @@
-' Job 4: the lookups while entering, the date picker, the stock panel and the numeric cells.
+' The lookups while entering, the date picker, the stock panel and the numeric cells.
 Public Class LookupTests
 
     <Fact>

@@ -1,4 +1,4 @@
-' Jobs 5 and 15: saving a purchase or a return, the checks that refuse a save, numbering and the
+' Saving a purchase or a return, the checks that refuse a save, numbering and the
 ' GL posting.
 Public Class SaveTests
 

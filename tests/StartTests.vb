@@ -1,6 +1,6 @@
 Imports System.IO
 
-' Jobs 1, 2, 14 and 16: the start, a linked document, access rights and closing.
+' The start, a linked document, access rights and closing.
 Public Class StartTests
 
     <Fact>

@@ -1,4 +1,4 @@
-' Jobs 6 to 13 on saved vouchers: find, previous / next, edit, undo, delete, copy, print and
+' Saved vouchers: find, previous / next, edit, undo, delete, copy, print and
 ' switching the branch.
 Public Class VoucherTests
 
