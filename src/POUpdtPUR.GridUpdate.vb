@@ -48,7 +48,7 @@ Partial Public Class POUpdtPUR
         ' must be set when this is called.
         If AddMode >= 1 And DataGridView1.ReadOnly = False And DataGridView1.RowCount > 0 Then
             ' The message is cleared to a single space rather than to an empty string.
-            txtMessage.Text = "" & " "      'MISRBTEMP.Text
+            txtMessage.Text = " "
 
             If MIs_HelpKey = True Then
                 With DataGridView1
@@ -99,7 +99,7 @@ Partial Public Class POUpdtPUR
                     'the locacode returns 0 when blank and is not handled in the grid
                     RsTemp = getdata(dsnCompType, dsnCompStr, mQuery)
 
-                    txtMessage.Text = "" & " "      'MISRBTEMP.Text
+                    txtMessage.Text = " "
 
                     ' When nothing is found, a blank code is accepted silently and only a
                     ' non-blank code beeps and shows the message. The typed value stays in the
@@ -135,9 +135,7 @@ Partial Public Class POUpdtPUR
                     End If
                     'end of code for an invalid locacode
 
-                    mlocacode_defa = DataGridView1(1, .CurrentCell.RowIndex).Value
-                    ' The location code just above is read by column position 1, the description
-                    ' by name, so moving the location column changes what is remembered.
+                    mlocacode_defa = DataGridView1("locacode", .CurrentCell.RowIndex).Value
                     mlocadesc_defa = DataGridView1.CurrentRow.Cells("locadesc").Value
 
                     ' The header fields are copied from the row before ShowStock runs, and this
@@ -164,7 +162,7 @@ Partial Public Class POUpdtPUR
                     'the locacode returns 0 when blank and is not handled in the grid
                     RsTemp = getdata(dsnCompType, dsnCompStr, mQuery)
 
-                    txtMessage.Text = "" & " "      'MISRBTEMP.Text
+                    txtMessage.Text = " "
 
                     If RsTemp.Rows.Count <= 0 Then
                         'in case the item is not defined
@@ -193,7 +191,7 @@ Partial Public Class POUpdtPUR
                     End If
                     'end of code for an invalid locacode
 
-                    mlocacode_defa = DataGridView1(1, .CurrentCell.RowIndex).Value
+                    mlocacode_defa = DataGridView1("locacode", .CurrentCell.RowIndex).Value
                     mlocadesc_defa = DataGridView1.CurrentRow.Cells("locadesc").Value
 
                     locacode.Text = DataGridView1.CurrentRow.Cells("locacode").Value
@@ -231,7 +229,7 @@ Partial Public Class POUpdtPUR
                         'the doclocacode returns 0 when blank and is not handled in the grid
                         RsTemp = getdata(dsnCompType, dsnCompStr, mQuery)
 
-                        txtMessage.Text = "" & " "      'MISRBTEMP.Text
+                        txtMessage.Text = " "
                         ' The description is blanked first so a rejected item code leaves no stale
                         ' description behind.
                         DataGridView1.CurrentRow.Cells("itemdesc").Value = " "
@@ -336,7 +334,7 @@ Partial Public Class POUpdtPUR
                         'the doclocacode returns 0 when blank and is not handled in the grid
                         RsTemp = getdata(dsnCompType, dsnCompStr, mQuery)
 
-                        txtMessage.Text = "" & " "      'MISRBTEMP.Text
+                        txtMessage.Text = " "
                         DataGridView1.CurrentRow.Cells("itemdesc").Value = " "
 
                         If RsTemp.Rows.Count <= 0 Then
