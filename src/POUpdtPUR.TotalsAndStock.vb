@@ -152,13 +152,13 @@ Partial Public Class POUpdtPUR
             .Columns("Stock").Width = 100
         End With
 
-        Dim qty As Integer
+        Dim i As Integer
         stockqty.Text = 0
-        For qty = 0 To DtStt.Rows.Count - 1
-            If Not IsDBNull(DtStt.Rows(qty)("Stock")) Then
+        For i = 0 To DtStt.Rows.Count - 1
+            If Not IsDBNull(DtStt.Rows(i)("Stock")) Then
                 ' The text is turned back into a number before the add, so this sums the values
                 ' rather than joining them.
-                stockqty.Text = stockqty.Text + Val(DtStt.Rows(qty)("Stock"))
+                stockqty.Text = stockqty.Text + Val(DtStt.Rows(i)("Stock"))
             End If
         Next
 
@@ -187,7 +187,6 @@ Partial Public Class POUpdtPUR
         Dim bdesc As String
         ' The branch can be switched only when no voucher is being entered.
         If AddMode <= 0 Then
-            RetStr = ""
             RetStr = HelpModule.HelpShow("brancode", Me.Name, brancode.Text, "brancode", CInt(Val(brancode.Text)), "")
             If Len(Trim(RetStr)) > 0 Then
                 brancode.Text = RetStr
@@ -260,10 +259,10 @@ Partial Public Class POUpdtPUR
         If Not (Len(Trim(cartcode.Text)) = 0) Then
             ' Single quotes are doubled so the code stays inside its SQL string literal.
             mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode='" & Replace(cartcode.Text, "'", "''") & "' "
-            Dim bb As DataTable
-            bb = getdata(dsnCompType, dsnCompStr, mQuery)
-            If bb.Rows.Count >= 1 Then
-                cartdesc.Text = IIf(IsDBNull(bb.Rows(0)("acctdesc")), "", bb.Rows(0)("acctdesc"))
+            Dim mDt As DataTable
+            mDt = getdata(dsnCompType, dsnCompStr, mQuery)
+            If mDt.Rows.Count >= 1 Then
+                cartdesc.Text = IIf(IsDBNull(mDt.Rows(0)("acctdesc")), "", mDt.Rows(0)("acctdesc"))
             ElseIf AddMode >= 1 Then
                 ' As for the vendor code, the focus is not put back.
                 MsgBox("Invalid Code, Please re-enter correct one!")
@@ -275,8 +274,6 @@ Partial Public Class POUpdtPUR
         Dim strHTTP As String
         TabControl1.SelectedTab = TabPage1
         Me.Cursor = Cursors.AppStarting
-        strHTTP = ""
-
         strHTTP = ConvertToHtmlFile_with_Images()
 
         Me.Cursor = Cursors.Default
