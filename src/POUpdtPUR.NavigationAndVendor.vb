@@ -143,7 +143,7 @@ SkipCheckKey:
 
             ' The first cell gets a serial number of the current row count plus one. Any error
             ' while adding is ignored.
-            .Rows.Add(New Object() {Val(DataGridView1.Rows.Count.ToString) + 1})
+            .Rows.Add(New Object() {DataGridView1.Rows.Count + 1})
             ' New lines start with the form's default location code and description.
             .Rows(DataGridView1.Rows.Count - 1).Cells("locacode").Value = mlocacode_defa
             .Rows(DataGridView1.Rows.Count - 1).Cells("locadesc").Value = mlocadesc_defa

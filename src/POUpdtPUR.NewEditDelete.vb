@@ -28,7 +28,7 @@ Partial Public Class POUpdtPUR
             If CurRec <= 0 Then
                 If AddMode = vbNull Then
                     Me.vochno.Text = "**NEW**"
-                    Me.vochdate.Value = Format(mCurrDate, sDTDefaultFMT).ToString
+                    Me.vochdate.Value = Format(mCurrDate, sDTDefaultFMT)
                 End If
             Else
                 If Len(Trim(Me.vochno.Text)) <> 0 Then
@@ -38,7 +38,7 @@ Partial Public Class POUpdtPUR
                     If dtTemp.Rows.Count >= 1 Then
                         Me.isCancel.Visible = IIf(IsDBNull(dtTemp.Rows(0).Item("iscancel")), False, IIf(dtTemp.Rows(0).Item("iscancel") <= 0, False, True))
                         Me.vochno.Text = IIf(IsDBNull(dtTemp.Rows(0).Item("vochno")), "", dtTemp.Rows(0).Item("vochno"))
-                        Me.vochdate.Value = Format(dtTemp.Rows(0).Item("vochdate"), sDTDefaultFMT).ToString
+                        Me.vochdate.Value = Format(dtTemp.Rows(0).Item("vochdate"), sDTDefaultFMT)
                         Me.corrcode.Text = IIf(IsDBNull(dtTemp.Rows(0).Item("corrcode")), "", dtTemp.Rows(0).Item("corrcode"))
                         Me.prtyname.Text = IIf(IsDBNull(dtTemp.Rows(0).Item("prtyname")), "", dtTemp.Rows(0).Item("prtyname"))
                         Me.address.Text = IIf(IsDBNull(dtTemp.Rows(0).Item("address")), "", dtTemp.Rows(0).Item("address"))

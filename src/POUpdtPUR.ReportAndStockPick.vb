@@ -10,7 +10,6 @@ Partial Public Class POUpdtPUR
     ''' so the printout matches the screen as long as the totals boxes are current.
     ''' </summary>
     Private Function ConvertToHtmlFile_with_Images() As String
-        Dim retVal As String = ""
         Dim sb As New StringBuilder
 
         sb.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
@@ -92,14 +91,6 @@ Partial Public Class POUpdtPUR
         ' removing a header column means changing every row here to match.
         sb.Append("<table width='100%' align='center' border='1px' cellpadding='5' cellspacing='0' ")
         sb.Append("style='border: solid 1px Silver; font-size: x-small;'>")
-
-        Dim sortfld, sortfld1 As String
-        sortfld = ""
-        sortfld = "TRANNO,ITEMCODE,ITEMDESC,ITEMBRAND"
-        sortfld = UCase(sortfld)
-        sortfld1 = ""
-        sortfld1 = "TRANNO"
-        sortfld1 = UCase(sortfld1)
 
         sb.Append("<tr align='center' valign='center'>")
 
@@ -585,8 +576,7 @@ Partial Public Class POUpdtPUR
         sb.Append("</body>")
         sb.Append("</html>")
 
-        retVal = sb.ToString()
-        Return retVal
+        Return sb.ToString()
 
     End Function
 

@@ -3,7 +3,7 @@ Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form
 
     Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSav.Click
-        Dim dtTemp As DataTable, mnewRec As Boolean, mCurrBdate As String
+        Dim dtTemp As DataTable, mnewRec As Boolean
         mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode='" & SqlText(corrcode.Text) & "' "
         dtTemp = getdata(dsnCompType, dsnCompStr, mQuery)
         If dtTemp.Rows.Count >= 1 Then
@@ -40,7 +40,6 @@ Partial Public Class POUpdtPUR
         txtMessage.Text = ""
         misErrors = vbEmpty
         mErrMessage = ""
-        mCurrBdate = Format(vochdate.Value, "yyyyMMdd")
         mnewRec = ChckPerd(vochdate.Value)
         If mnewRec = False Then
             MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
@@ -80,7 +79,7 @@ Partial Public Class POUpdtPUR
         If Len(Trim(mErrMessage)) <= 0 Then
             '-----------------------
             mQuery = "Update glmast" & sYearTag & " Set "
-            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
             mQuery = mQuery & "squoteno='',"
             mQuery = mQuery & "corrcode='" & SqlText(corrcode.Text) & "',"
             mQuery = mQuery & "corrdesc='" & Trim(Replace(prtyname.Text, "'", "")) & "',"
@@ -187,7 +186,7 @@ Partial Public Class POUpdtPUR
                 mTranQuery = mTranQuery & "iscancel) "
                 mTranQuery = mTranQuery & "Values(" & Val(brancode.Text) & ",'" & SqlText(vochtype.Text) & "','" & SqlText(vochno.Text) & "',"
                 mTranQuery = mTranQuery & mtranno & ","
-                mTranQuery = mTranQuery & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                mTranQuery = mTranQuery & "'" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
                 If IsDBNull(DataGridView1.Rows(i).Cells("locacode").Value) = True Then
                     mTranQuery = mTranQuery & "1,"
                 Else

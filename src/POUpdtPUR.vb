@@ -50,7 +50,7 @@ Partial Public Class POUpdtPUR
             Case Keys.Enter
                 ' Matching is on the exact runtime type name, upper-cased, so a control subclassed
                 ' under another name falls to the default key handling.
-                Select Case ActiveControl.GetType().Name.Trim.ToString.ToUpper
+                Select Case ActiveControl.GetType().Name.Trim.ToUpper
                     Case "NumericUpDown".ToUpper
                         SendKeys.Send("{tab}")
                         Return True
