@@ -535,8 +535,8 @@ Partial Public Class POUpdtPUR
                     ' IsPickDate is cleared before the dialog and tested after it, and the cell
                     ' changes only when it is True on return. ShowDialog is modal, so the lines
                     ' below wait for the dialog to close.
-                    Dim vIsPickDate As New ADPickDate
-                    vIsPickDate.ShowDialog()
+                    Dim vPickDate As New ADPickDate
+                    vPickDate.ShowDialog()
                     If IsPickDate = True Then
 
                         ' A blank sPickDate leaves the cell as it was.

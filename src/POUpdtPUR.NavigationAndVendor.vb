@@ -27,7 +27,7 @@ Partial Public Class POUpdtPUR
 
     Private Sub cmdPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrev.Click
         TabControl1.SelectedTab = TabPage1
-        Dim mChNo As String = "" : Dim [cdate] As Date
+        Dim mChNo As String = "" : Dim mLimitDate As Date
 
         Dim mDt As DataTable
         ' vochno is compared as a string, so "Previous" follows text order. For example, "10"
@@ -37,8 +37,8 @@ Partial Public Class POUpdtPUR
         ' A zero sReportLimitDays means no limit. Otherwise only vouchers dated within that many
         ' days back from now are stepped to.
         If sReportLimitDays <> 0 Then
-            [cdate] = Now.AddDays(-sReportLimitDays)
-            mQuery = mQuery & "and vochdate>='" & Format([cdate], sDtQuery) & "' "
+            mLimitDate = Now.AddDays(-sReportLimitDays)
+            mQuery = mQuery & "and vochdate>='" & Format(mLimitDate, sDtQuery) & "' "
         End If
         mDt = getdata(dsnCompType, dsnCompStr, mQuery)
         ' MAX over no matching rows still gives one row holding NULL, so the empty-voucher check
@@ -53,7 +53,7 @@ Partial Public Class POUpdtPUR
 
     Private Sub cmdNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNext.Click
         TabControl1.SelectedTab = TabPage1
-        Dim mChNo As String = "" : Dim [cdate] As Date
+        Dim mChNo As String = "" : Dim mLimitDate As Date
         Dim mDt As DataTable
         ' This mirrors "Previous" with MIN and ">" so that it steps to the next voucher number in
         ' text order.
@@ -61,8 +61,8 @@ Partial Public Class POUpdtPUR
         mQuery = mQuery & "vochno>'" & Replace(vochno.Text, "'", "''") & "' "
 
         If sReportLimitDays <> 0 Then
-            [cdate] = Now.AddDays(-sReportLimitDays)
-            mQuery = mQuery & "and vochdate>='" & Format([cdate], sDtQuery) & "' "
+            mLimitDate = Now.AddDays(-sReportLimitDays)
+            mQuery = mQuery & "and vochdate>='" & Format(mLimitDate, sDtQuery) & "' "
         End If
 
         mDt = getdata(dsnCompType, dsnCompStr, mQuery)

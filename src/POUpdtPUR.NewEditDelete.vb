@@ -239,7 +239,6 @@ Partial Public Class POUpdtPUR
         Me.TabControl1.SelectedTab = TabPage1
         Dim dt As DataTable
         If AddMode = vbEmpty Then
-            Dim vochdate As Date = Me.vochdate.Value
             Me.mQuery = "select count(*) as cnt from ictrancns where (iscancel is null or iscancel<=0) and "
             Me.mQuery &= "sysbatchid in(select x.sysbatchid from ictran x "
             Me.mQuery &= "where (x.iscancel is null or x.iscancel<=0) and x.brancode=" & Val(Me.brancode.Text) & " and "
